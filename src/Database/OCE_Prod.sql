@@ -1,0 +1,7 @@
+CREATE TABLE Products (
+    BeginningInventory INT NOT NULL
+);
+CREATE TABLE PurchaseOrders (
+    ReferenceID INT NOT NULL,
+    OrderDate DATETIME NULL
+);
