@@ -252,7 +252,7 @@ Public Class frmHistory
         End With
 
         pgbBulk.Value = 0
-        lngItem = 0
+        lngItem = 1
         lngOPDCount = 0
 
         'Loop through the resultset, updating database records for all tables
@@ -425,7 +425,7 @@ Public Class frmHistory
             lngCardsExpire = CType(.ExecuteScalar, Integer)
         End With
         If lngCardsExpire > 0 Then
-            strCardMsg = Format(CStr(lngCardsExpire), "#,##0") & _
+            strCardMsg = Format(lngCardsExpire, "#,##0") & _
                 " credit cards have expired or will expire in a month." & _
                 ControlChars.Cr & ControlChars.Lf
             strCardMsg = strCardMsg & "Do you want to add one year " & _
