@@ -81,23 +81,23 @@ Module FormDriver
     Function Click(ByVal frmTest As Form, ByVal strButton As String, Optional ByVal strAnswer As String = "OK",
                    Optional ByVal strDuring As String = Nothing) As String
         Dim strMessage As String = Nothing
-        Dim tmrUser As New Timer With {.Interval = 1}
-        AddHandler tmrUser.Tick,
-            Sub()
-                If strDuring IsNot Nothing AndAlso Find(Of Button)(frmTest, strDuring).Enabled Then
-                    Find(Of Button)(frmTest, strDuring).PerformClick()
-                    strDuring = Nothing
-                End If
-                For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If frmOpen Is frmTest Then Continue For
-                    tmrUser.Stop()
-                    strMessage = CStr(frmOpen.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmOpen))
-                    CType(frmOpen.Controls.Cast(Of Control)().First(Function(ctlButton) ctlButton.Text = strAnswer), Button).PerformClick()
-                Next
-            End Sub
-        tmrUser.Start()
-        Find(Of Button)(frmTest, strButton).PerformClick()
-        tmrUser.Dispose()
+        Using tmrUser As New Timer With {.Interval = 1}
+            AddHandler tmrUser.Tick,
+                Sub()
+                    If strDuring IsNot Nothing AndAlso Find(Of Button)(frmTest, strDuring).Enabled Then
+                        Find(Of Button)(frmTest, strDuring).PerformClick()
+                        strDuring = Nothing
+                    End If
+                    For Each frmOpen As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If frmOpen Is frmTest Then Continue For
+                        tmrUser.Stop()
+                        strMessage = CStr(frmOpen.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frmOpen))
+                        CType(frmOpen.Controls.Cast(Of Control)().First(Function(ctlButton) ctlButton.Text = strAnswer), Button).PerformClick()
+                    Next
+                End Sub
+            tmrUser.Start()
+            Find(Of Button)(frmTest, strButton).PerformClick()
+        End Using
         Return strMessage
     End Function
 
