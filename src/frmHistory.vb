@@ -163,6 +163,9 @@ Public Class frmHistory
         pgbBulk.Value = 0
         lngItem = 1
         lngOPDCount = 0
+        ' DoEvents below runs clicks, and Connect reads the limits after calling this, so
+        ' Disconnect waits for the loop.
+        cmdConnect.Enabled = False
         For lngOrder = 1 To intOrders
             'Check if the day is completed
             If lngItem >= CInt(lngOPDCount * sngOPDIncr) + lngOPD Then
@@ -178,6 +181,7 @@ Public Class frmHistory
             'Update the progress bar
             pgbBulk.Value = lngOrder
         Next
+        cmdConnect.Enabled = True
 
         ' Update the controls
         txtEndDate.Text = Format(datVal, "Short Date")
@@ -260,133 +264,139 @@ Public Class frmHistory
         With rdrCust
             ' Each UPDATE commits on its own, so after a halt or an exception the orders already
             ' processed keep their new dates.
-            Do While .Read
-                Randomize()
-                lngInvoice = rdrCust.GetInt32(0)
-                'Get the number of orders for the current day
-                lngOPD = CInt(lngOPDCount * sngOPDIncr) + lngOPDStart
-                'Get the number of hours between based on orders per day
-                sngHours = 23! / lngOPD
-                'Update the date
-                datDay = datDay.AddHours(sngHours)
-                'Build the new Orders table SQL update statement
-                strSQL = "UPDATE Orders SET OrderDate = @OrderDate"
-                'Only update shipped dates
-                If Not IsDBNull(rdrCust.Item(1)) Then
-                    'Ship 7 days later
-                    strSQL = strSQL & ", RequiredShipDate = @RequiredShipDate"
-                End If
-                strSQL = strSQL & ", LastStatusUpdate = @LastStatusUpdate"
-                strSQL = strSQL & " WHERE OrderID = @OrderID"
-                'Apply the command to the Customer database
-                With cmmLocalCust
-                    .CommandText = strSQL
-                    .Parameters.Clear()
-                    .Parameters.AddWithValue("@OrderDate", datDay)
-                    ' This is added even when the SQL has no @RequiredShipDate. SQL Server ignores
-                    ' an unused parameter, so null ship dates stay null.
-                    .Parameters.AddWithValue("@RequiredShipDate", datDay.AddDays(7))
-                    .Parameters.AddWithValue("@LastStatusUpdate", datDay.AddSeconds(5))
-                    .Parameters.AddWithValue("@OrderID", lngInvoice)
-                    ' Sums rows affected across all five updates, so one order counts once for
-                    ' every row it touches in any table.
-                    lngStatus = lngStatus + .ExecuteNonQuery
-                End With
-
-                'Get the ship date
-                If datDay.Hour < 8 Then
-                    'Before 8:00 AM - between 9:00 AM and 5:00 PM the same day
-                    datStartHour = datDay.AddHours(9 - datDay.Hour + (Rnd() * 8))
-                ElseIf datDay.Hour > 15 Then
-                    'After 4:00 PM - between 8:00 AM and 12:00 PM the next day
-                    datStartHour = datDay.AddHours((-datDay.Hour + 8) + (Rnd() * 4))
-                    datStartHour = datStartHour.AddDays(1)
-                Else
-                    'During the day - add 1 or 2 hours
-                    datStartHour = datDay.AddHours(1 + Rnd())
-                End If
-                'Update the PurchaseOrders table in OCE_Prod
-                '1-3 seconds after the order
-                strSQL = "UPDATE PurchaseOrders SET OrderDate = @OrderDate"
-                strSQL = strSQL & " WHERE ReferenceID = @ReferenceID"
-                With cmmProd
-                    .CommandText = strSQL
-                    .Parameters.Clear()
-                    .Parameters.AddWithValue("@OrderDate", datDay.AddSeconds(1 + (Rnd() * 2)))
-                    .Parameters.AddWithValue("@ReferenceID", lngInvoice)
-                    lngStatus = lngStatus + .ExecuteNonQuery
-
-                End With
-
-                ' Updating Invoices' Ship date
-                strSQL = "UPDATE Invoices SET OrderDate = @OrderDate"
-                strSQL = strSQL & ", ShipDate = @ShipDate"
-                strSQL = strSQL & " WHERE OrderID = @OrderID"
-                'Apply the command to the Customer database
-                With cmmLocalCust
-                    .CommandText = strSQL
-                    .Parameters.Clear()
-                    .Parameters.AddWithValue("@OrderDate", datDay)
-                    .Parameters.AddWithValue("@ShipDate", datStartHour)
-                    .Parameters.AddWithValue("@OrderID", lngInvoice)
-                    lngStatus = lngStatus + .ExecuteNonQuery
-                End With
-
-                'Update the OMB_Network database
-                strSQL = "UPDATE Transactions SET TransactionDate = @TransactionDate"
-                ' Type 31 rows take the order time and rows above 31 take the ship time. Each is 1
-                ' to just under 3 seconds later, since Rnd is in [0, 1).
-                strSQL = strSQL & " WHERE Reference = @Reference" & _
-                    " AND TransactionTypeID = 31"
-                With cmmNet
-                    .CommandText = strSQL
-                    .Parameters.Clear()
-                    .Parameters.AddWithValue("@TransactionDate", datDay.AddSeconds(1 + (Rnd() * 2)))
-                    .Parameters.AddWithValue("@Reference", lngInvoice)
-                    lngStatus = lngStatus + .ExecuteNonQuery
-                End With
-                strSQL = "UPDATE Transactions SET TransactionDate = @TransactionDate"
-                strSQL = strSQL & " WHERE Reference = @Reference" & _
-                    " AND TransactionTypeID > 31"
-                With cmmNet
-                    .CommandText = strSQL
-                    .Parameters.Clear()
-                    .Parameters.AddWithValue("@TransactionDate", datStartHour.AddSeconds(1 + (Rnd() * 2)))
-                    .Parameters.AddWithValue("@Reference", lngInvoice)
-                    lngStatus = lngStatus + .ExecuteNonQuery
-                End With
-                'Check if the day is completed
-                If lngItem >= lngOPD Then
-                    'Back to midnight
-                    datDay = datDay.AddHours(-datDay.Hour)
-                    'Increment the date
-                    datDay = datDay.AddDays(1)
-                    'Increment the day count
-                    lngOPDCount = lngOPDCount + 1
-                    txtOPD.Text = CStr(lngItem)
-                    lngItem = 0
-                    ' This is the only point where a Halt click is seen, so a halt always finishes
-                    ' the current day first.
-                    Application.DoEvents()
-                    'The halt button can be clicked
-                    If blnHalt Then
-                        'Exit the loop
-                        Exit Do
+            ' Disconnect would close cnnCust under the open reader.
+            cmdConnect.Enabled = False
+            Try
+                Do While .Read
+                    Randomize()
+                    lngInvoice = rdrCust.GetInt32(0)
+                    'Get the number of orders for the current day
+                    lngOPD = CInt(lngOPDCount * sngOPDIncr) + lngOPDStart
+                    'Get the number of hours between based on orders per day
+                    sngHours = 23! / lngOPD
+                    'Update the date
+                    datDay = datDay.AddHours(sngHours)
+                    'Build the new Orders table SQL update statement
+                    strSQL = "UPDATE Orders SET OrderDate = @OrderDate"
+                    'Only update shipped dates
+                    If Not IsDBNull(rdrCust.Item(1)) Then
+                        'Ship 7 days later
+                        strSQL = strSQL & ", RequiredShipDate = @RequiredShipDate"
                     End If
-                End If
-                lngItem = lngItem + 1
-                With pgbBulk
-                    ' Maximum was set from intOrders by cmdTest_Click, which cmdConnect_Click runs
-                    ' before enabling Commit.
-                    .Value = .Value + 1
-                End With
-            Loop
-            ' Closed so cnnCust can run commands again for the other buttons.
-            rdrCust.Close()
+                    strSQL = strSQL & ", LastStatusUpdate = @LastStatusUpdate"
+                    strSQL = strSQL & " WHERE OrderID = @OrderID"
+                    'Apply the command to the Customer database
+                    With cmmLocalCust
+                        .CommandText = strSQL
+                        .Parameters.Clear()
+                        .Parameters.AddWithValue("@OrderDate", datDay)
+                        ' This is added even when the SQL has no @RequiredShipDate. SQL Server ignores
+                        ' an unused parameter, so null ship dates stay null.
+                        .Parameters.AddWithValue("@RequiredShipDate", datDay.AddDays(7))
+                        .Parameters.AddWithValue("@LastStatusUpdate", datDay.AddSeconds(5))
+                        .Parameters.AddWithValue("@OrderID", lngInvoice)
+                        ' Sums rows affected across all five updates, so one order counts once for
+                        ' every row it touches in any table.
+                        lngStatus = lngStatus + .ExecuteNonQuery
+                    End With
+
+                    'Get the ship date
+                    If datDay.Hour < 8 Then
+                        'Before 8:00 AM - between 9:00 AM and 5:00 PM the same day
+                        datStartHour = datDay.AddHours(9 - datDay.Hour + (Rnd() * 8))
+                    ElseIf datDay.Hour > 15 Then
+                        'After 4:00 PM - between 8:00 AM and 12:00 PM the next day
+                        datStartHour = datDay.AddHours((-datDay.Hour + 8) + (Rnd() * 4))
+                        datStartHour = datStartHour.AddDays(1)
+                    Else
+                        'During the day - add 1 or 2 hours
+                        datStartHour = datDay.AddHours(1 + Rnd())
+                    End If
+                    'Update the PurchaseOrders table in OCE_Prod
+                    '1-3 seconds after the order
+                    strSQL = "UPDATE PurchaseOrders SET OrderDate = @OrderDate"
+                    strSQL = strSQL & " WHERE ReferenceID = @ReferenceID"
+                    With cmmProd
+                        .CommandText = strSQL
+                        .Parameters.Clear()
+                        .Parameters.AddWithValue("@OrderDate", datDay.AddSeconds(1 + (Rnd() * 2)))
+                        .Parameters.AddWithValue("@ReferenceID", lngInvoice)
+                        lngStatus = lngStatus + .ExecuteNonQuery
+
+                    End With
+
+                    ' Updating Invoices' Ship date
+                    strSQL = "UPDATE Invoices SET OrderDate = @OrderDate"
+                    strSQL = strSQL & ", ShipDate = @ShipDate"
+                    strSQL = strSQL & " WHERE OrderID = @OrderID"
+                    'Apply the command to the Customer database
+                    With cmmLocalCust
+                        .CommandText = strSQL
+                        .Parameters.Clear()
+                        .Parameters.AddWithValue("@OrderDate", datDay)
+                        .Parameters.AddWithValue("@ShipDate", datStartHour)
+                        .Parameters.AddWithValue("@OrderID", lngInvoice)
+                        lngStatus = lngStatus + .ExecuteNonQuery
+                    End With
+
+                    'Update the OMB_Network database
+                    strSQL = "UPDATE Transactions SET TransactionDate = @TransactionDate"
+                    ' Type 31 rows take the order time and rows above 31 take the ship time. Each is 1
+                    ' to just under 3 seconds later, since Rnd is in [0, 1).
+                    strSQL = strSQL & " WHERE Reference = @Reference" & _
+                        " AND TransactionTypeID = 31"
+                    With cmmNet
+                        .CommandText = strSQL
+                        .Parameters.Clear()
+                        .Parameters.AddWithValue("@TransactionDate", datDay.AddSeconds(1 + (Rnd() * 2)))
+                        .Parameters.AddWithValue("@Reference", lngInvoice)
+                        lngStatus = lngStatus + .ExecuteNonQuery
+                    End With
+                    strSQL = "UPDATE Transactions SET TransactionDate = @TransactionDate"
+                    strSQL = strSQL & " WHERE Reference = @Reference" & _
+                        " AND TransactionTypeID > 31"
+                    With cmmNet
+                        .CommandText = strSQL
+                        .Parameters.Clear()
+                        .Parameters.AddWithValue("@TransactionDate", datStartHour.AddSeconds(1 + (Rnd() * 2)))
+                        .Parameters.AddWithValue("@Reference", lngInvoice)
+                        lngStatus = lngStatus + .ExecuteNonQuery
+                    End With
+                    'Check if the day is completed
+                    If lngItem >= lngOPD Then
+                        'Back to midnight
+                        datDay = datDay.AddHours(-datDay.Hour)
+                        'Increment the date
+                        datDay = datDay.AddDays(1)
+                        'Increment the day count
+                        lngOPDCount = lngOPDCount + 1
+                        txtOPD.Text = CStr(lngItem)
+                        lngItem = 0
+                        ' This is the only point where a Halt click is seen, so a halt always finishes
+                        ' the current day first.
+                        Application.DoEvents()
+                        'The halt button can be clicked
+                        If blnHalt Then
+                            'Exit the loop
+                            Exit Do
+                        End If
+                    End If
+                    lngItem = lngItem + 1
+                    With pgbBulk
+                        ' Maximum was set from intOrders by cmdTest_Click, which cmdConnect_Click runs
+                        ' before enabling Commit.
+                        .Value = .Value + 1
+                    End With
+                Loop
+            Finally
+                ' Closed so cnnCust can run commands again for the other buttons, also after an error.
+                rdrCust.Close()
+                cnnLocalCust.Close()
+                cmdConnect.Enabled = True
+            End Try
             'Display the last order date
             txtEndDate.Text = Format(datDay, "Short Date")
         End With
-        cnnLocalCust.Close()
         cmdClose.Enabled = True
         cmdHalt.Enabled = False
         ControlState(True)

@@ -40,7 +40,8 @@ Public Class FormJobs
 
     <Fact>
     Public Sub Connect_ShowsOrdersDatesAndLimits()
-        Click(frmTest, "cmdConnect")
+        ' Disconnect, clicked while the dry run counts the days, waits until Connect is done
+        Click(frmTest, "cmdConnect", "OK", "cmdConnect")
         Assert.Equal("Disconnect", Find(Of Button)(frmTest, "cmdConnect").Text)
         Assert.Equal("10", Shown(frmTest, "txtOrders"))
         Assert.Equal(Format(#1/1/2001#, "Short Date"), Shown(frmTest, "txtStartDate"))
@@ -76,7 +77,8 @@ Public Class FormJobs
         Click(frmTest, "cmdConnect")
         Click(frmTest, "cmdTest")
         Dim strTestEnd As String = Shown(frmTest, "txtEndDate")
-        Dim strMessage As String = Click(frmTest, "cmdCommitDates")
+        ' Disconnect, clicked while the reader is open, waits until the dates are written
+        Dim strMessage As String = Click(frmTest, "cmdCommitDates", "OK", "cmdConnect")
 
         Assert.Matches("^50 records updated in \d+ minutes\.$", strMessage)
         Assert.Equal(strTestEnd, Shown(frmTest, "txtEndDate"))
