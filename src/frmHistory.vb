@@ -94,7 +94,7 @@ Public Class frmHistory
                 End If
             End If
             ' Four quarters back, the same as the initial updQuarters value of 4 (4 × -3 months).
-            txtStartDate.Text = Format(CStr(datStart.AddYears(-1)), "Short Date")
+            txtStartDate.Text = Format(datStart.AddYears(-1), "Short Date")
             ' Assume new database and run the test and the display procedures
             cmdTest_Click(Nothing, Nothing)
             UpdateChargeLimits()
