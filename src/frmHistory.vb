@@ -39,7 +39,7 @@ Public Class frmHistory
             ";Initial Catalog=OCE_Cust;Integrated Security=SSPI"
         strProdConn = "Data Source=" & strProdServer & _
             ";Initial Catalog=OCE_Prod;Integrated Security=SSPI"
-        strNetConn = ";Data Source=" & strNetServer & _
+        strNetConn = "Data Source=" & strNetServer & _
             ";Initial Catalog=OMB_Network;Integrated Security=SSPI"
 
     End Sub
